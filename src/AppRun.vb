@@ -4,7 +4,7 @@ Public Class AppRun
         ' 处理命令行参数
         Dim objParams As Hashtable = New Hashtable(args.Length)
         Dim strParam As String
-        Dim i As Short
+        Dim i As Integer
         Dim strKey, strValue As String
         For Each strParam In args
             i = strParam.IndexOf("=")
