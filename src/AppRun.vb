@@ -16,8 +16,7 @@ Public Class AppRun
         Next
         If objParams.ContainsKey("file") Then strTargetdir = objParams("file")
 
-        Dim strFolderPath As String = strTargetdir + "\App_Data"
-        ChangeFolderSettings(strFolderPath)
+        ChangeFolderSettings(strTargetdir + "\App_Data")
         ChangeFolderSettings(strTargetdir + "\pic")
     End Sub
     Private Shared Sub ChangeFolderSettings(ByVal strFolderPath As String)
