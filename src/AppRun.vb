@@ -25,18 +25,16 @@ Public Class AppRun
         Dim strCommand As String = "cmd /c echo y| CACLS """ + strFolderPath.Replace("""", "") + """"
         Dim strCmd As String
         Dim objShell As Object
-        Dim iReturn As Object
         objShell = CreateObject("WScript.Shell")
         ' /E edits the existing list rather than replacing it; /T recurses.
         strCmd = strCommand + " /E /C /T /G Users:C"
-        iReturn = objShell.run(strCmd, 0, True)
+        objShell.run(strCmd, 0, True)
 
         strCmd = strCommand + " /E /C /T /G ASPNET:C"
-        iReturn = objShell.run(strCmd, 0, True)
+        objShell.run(strCmd, 0, True)
 
         strCmd = strCommand + " /E /C /T /G Networkservice:C"
-        iReturn = objShell.run(strCmd, 0, True)
-        iReturn = Nothing
+        objShell.run(strCmd, 0, True)
         objShell = Nothing
     End Sub
 End Class
